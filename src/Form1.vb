@@ -651,6 +651,10 @@ Public Class Form1
         End If
     End Sub
 
+    Private Sub Form1_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        CloseApplication()
+    End Sub
+
     Private Sub MyContextMenu_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyContextMenu.Popup
         Dim p As Drawing.Point
         p = MyListBox.PointToClient(MousePosition)

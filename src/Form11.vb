@@ -1,0 +1,4 @@
+' PLACEHOLDER
+Public Class Form11
+    Inherits Form
+End Class

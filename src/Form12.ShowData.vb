@@ -1,0 +1,5 @@
+' PLACEHOLDER
+Partial Public Class Form12
+    Private Sub ShowData(ByVal e As PaintEventArgs)
+    End Sub
+End Class

@@ -1,0 +1,114 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Drives the program as its user and the window manager would: the start, activations, clicks on
+''' controls and menu items, answers to message boxes, and a restart.
+''' </summary>
+Friend Module App
+
+    Public Function F() As DeviceApplication1.My.MyProject.MyForms
+        Return DeviceApplication1.My.MyProject.Forms
+    End Function
+
+    ''' <summary>
+    ''' Shows the main window as the program's start does, and activates it.
+    ''' </summary>
+    Public Function Start() As DeviceApplication1.Form1
+        F.Form1.Visible = True
+        Activate(F.Form1)
+        Return F.Form1
+    End Function
+
+    ''' <summary>
+    ''' Closes the program as its main window does, then starts it again. Fresh removes the data
+    ''' file and the registry values first, so the start is a first one.
+    ''' </summary>
+    Public Function Restart(Optional ByVal Fresh As Boolean = False) As DeviceApplication1.Form1
+        Dim DataFile As String = F.Form1.GetDataFile()
+        Dim Key As String = F.Form1.RegistryPath
+        F.Form1.CloseApplication()
+        ' Takes in the quit message of Application.Exit, which would end the next message box.
+        Application.DoEvents()
+        For Each p As PropertyInfo In F.GetType.GetProperties
+            If p.CanWrite Then p.SetValue(F, Nothing, Nothing)
+        Next
+        If Fresh Then
+            File.Delete(DataFile)
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Key.Substring(Key.IndexOf("\") + 1), False)
+        End If
+        Return Start()
+    End Function
+
+    Public Sub Activate(ByVal Target As Form)
+        Raise(Target, "OnActivated")
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a menu item or a control.
+    ''' </summary>
+    Public Sub Click(ByVal Target As Object)
+        If TypeOf Target Is MenuItem Then
+            CType(Target, MenuItem).PerformClick()
+        Else
+            Raise(Target, "OnClick")
+        End If
+    End Sub
+
+    Public Sub Raise(ByVal Target As Object, ByVal Method As String)
+        Target.GetType.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, _
+            New Type() {GetType(EventArgs)}, Nothing).Invoke(Target, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message box with Answer; the returned list then holds its message.
+    ''' </summary>
+    Public Function AnswerMsgBox(ByVal Answer As DialogResult) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Tick As New Timer
+        Tick.Interval = 50
+        AddHandler Tick.Tick, Sub()
+                                  For Each Box As Form In Application.OpenForms
+                                      If Box.GetType.Name.Contains("MessageBox") Then
+                                          Tick.Stop()
+                                          Texts.Add(Field(Box, "msgbox_text"))
+                                          Box.DialogResult = Answer
+                                          Exit For
+                                      End If
+                                  Next
+                              End Sub
+        Tick.Start()
+        Return Texts
+    End Function
+
+    Public Function Field(ByVal Target As Object, ByVal Name As String) As Object
+        Return Target.GetType.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Target)
+    End Function
+
+    ''' <summary>
+    ''' Creates an account through Form5's New and the account form, and returns its ID.
+    ''' </summary>
+    Public Function NewAccount(ByVal Name As String, ByVal CurrencyCode As String) As Integer
+        Activate(F.Form5)
+        Click(F.Form5.MenuItem1)
+        Activate(F.Form6)
+        F.Form6.TextBox1.Text = Name
+        F.Form6.ComboBox1.SelectedItem = CurrencyCode
+        Click(F.Form6.ButtonOk)
+        Return F.Form1.DataSet11.Account(F.Form1.DataSet11.Account.Count - 1).ID
+    End Function
+
+    ''' <summary>
+    ''' Chooses an account on Form5, as activating its row does, and comes back to Form1.
+    ''' </summary>
+    Public Sub ChooseAccount(ByVal ID As Integer)
+        F.Form5.Visible = True
+        Activate(F.Form5)
+        For Each Item As ListViewItem In F.Form5.MyListBox.Items
+            Item.Selected = (CInt(Item.Tag) = ID)
+        Next
+        Raise(F.Form5.MyListBox, "OnItemActivate")
+        Activate(F.Form1)
+    End Sub
+
+End Module
