@@ -29,6 +29,42 @@ Public Class Form12
 
     End Sub
     ''' <summary>
+    ''' Draws the pie of rows 0 to RecordsCount, slice by slice from the angles in column 3, and
+    ''' lists them with a square of the slice's colour. With RecordsCount -1 only the circle shows.
+    ''' </summary>
+    Private Sub ShowData(ByVal e As System.Windows.Forms.PaintEventArgs)
+        Dim Colors() As Color = {Color.Red, Color.Blue, Color.Green, Color.Orange, Color.Purple, Color.Gold, Color.Cyan, Color.Magenta, Color.Brown, Color.Gray}
+        Dim Diam As Integer = Math.Min(StartY - EndY, MaxX) - 10
+        Dim PieRect As New Rectangle(StartX - Diam / 2, (StartY + EndY - Diam) / 2, Diam, Diam)
+        Dim Angle As Integer = -90
+        Dim Item As ListViewItem
+        Dim ItemName As String
+        ListView1.Items.Clear()
+        ImageList1.Images.Clear()
+        For i As Integer = 0 To RecordsCount
+            e.Graphics.FillPie(New SolidBrush(Colors(i Mod 10)), PieRect, Angle, DataArray(i, 3))
+            Angle += DataArray(i, 3)
+            ImageList1.Images.Add(CreateBitmap(16, Colors(i Mod 10)))
+            ' The two keys DataPrepare gives to moves with no known category or payee.
+            If DataArray(i, 0) = 999999 Then
+                ItemName = "Other expense"
+            ElseIf DataArray(i, 0) = 888888 Then
+                ItemName = "Other income"
+            ElseIf ReportType = 2 Then
+                ItemName = Form1.DataSet11.Payee.FindByID(DataArray(i, 0)).s_Name
+            Else
+                ItemName = Form1.GetCategoryName(DataArray(i, 0))
+            End If
+            Item = New ListViewItem(ItemName)
+            Item.ImageIndex = i
+            Item.SubItems.Add(Replace((DataArray(i, 1) / 100).ToString("C"), Form1.CurrencySymb, ""))
+            ' Column 2 is in hundredths of a percent.
+            Item.SubItems.Add((DataArray(i, 2) / 100).ToString("N2") & "%")
+            ListView1.Items.Add(Item)
+        Next
+        e.Graphics.DrawEllipse(BlackPen, PieRect)
+    End Sub
+    ''' <summary>
     ''' Square of side i pixels filled with one colour.
     ''' </summary>
     Public Function CreateBitmap(ByVal i As Integer, ByVal MyColor As Color) As Bitmap
@@ -274,7 +310,13 @@ Public Class Form12
         Me.Visible = False
     End Sub
 
-    Private Sub ShowReportSet(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click, LinkLabel4.Click, LinkLabel3.Click, LinkLabel2.Click, LinkLabel1.Click, MenuItem2.Click
+    Private Sub ShowReportSet(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click, LinkLabel4.Click, LinkLabel3.Click, LinkLabel2.Click, LinkLabel1.Click
         ReportSet.Visible = True
+    End Sub
+
+    Private Sub ReportSet_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportSet.LostFocus
+        ReportSet.Visible = False
+        ShowHeader()
+        Me.Refresh()
     End Sub
 End Class

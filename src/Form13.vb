@@ -422,7 +422,7 @@ Public Class Form13
         i = 0
         DataCount = Form1.DataSet11.ArcMove.Count()
         Datum0 = DateSerial(1980, 1, 1)
-        MoveID = 0
+        MoveID = -1
 
         For i = 0 To DataCount - 1
             Pointer = Form1.DataSet11.ArcMove(i)
@@ -436,7 +436,7 @@ Public Class Form13
                 If DataArray(j) < Pointer.ID Then DataArray(j) = Pointer.ID
             End If
             ' The opening balance comes from the latest-dated movement before Datum1 and not
-            ' before 1980, with the highest ID breaking ties on that date.
+            ' before 1980, with the highest ID breaking ties on that date; with none it is 0.
             If Pointer.d_Date >= Datum0 And Pointer.d_Date < Datum1 And Pointer.i_Account = AccID Then
                 If Pointer.d_Date = Datum0 Then
                     If Pointer.ID > MoveID Then MoveID = Pointer.ID
@@ -449,7 +449,7 @@ Public Class Form13
             End If
         Next
 
-        InValue = Form1.DataSet11.ArcMove.FindByID(MoveID).i_OutSaldo
+        If MoveID >= 0 Then InValue = Form1.DataSet11.ArcMove.FindByID(MoveID).i_OutSaldo
         DataArray(0) = InValue
         ' Days without a movement repeat the previous balance, which draws the flat parts of the
         ' step line.

@@ -27,17 +27,40 @@ Friend Module App
     Public Function Restart(Optional ByVal Fresh As Boolean = False) As DeviceApplication1.Form1
         Dim DataFile As String = F.Form1.GetDataFile()
         Dim Key As String = F.Form1.RegistryPath
-        F.Form1.CloseApplication()
-        ' Takes in the quit message of Application.Exit, which would end the next message box.
-        Application.DoEvents()
+        Dim Main As DeviceApplication1.Form1 = F.Form1
+        ' The other screens go first, so that their closing handlers do not act on a closed
+        ' Form1 and make a new one.
         For Each p As PropertyInfo In F.GetType.GetProperties
-            If p.CanWrite Then p.SetValue(F, Nothing, Nothing)
+            If p.Name <> "Form1" Then p.SetValue(F, Nothing, Nothing)
         Next
+        Main.CloseApplication()
+        ' Takes in the quit message of Application.Exit, which would end the next message box.
+        For i As Integer = 1 To 10
+            Threading.Thread.Sleep(20)
+            Application.DoEvents()
+        Next
+        F.Form1 = Nothing
         If Fresh Then
             File.Delete(DataFile)
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Key.Substring(Key.IndexOf("\") + 1), False)
         End If
         Return Start()
+    End Function
+
+    ''' <summary>
+    ''' Clicks the header item ID on the screen that holds Header, and activates the screen shown.
+    ''' </summary>
+    Public Function Header(ByVal Screen As Form, ByVal ID As Integer) As Form
+        For Each Link As Control In Screen.Controls.Find("MyHeader1", False)(0).Controls(0).Controls
+            If CInt(Link.Tag) = ID Then Click(Link)
+        Next
+        For Each Shown As Form In Application.OpenForms
+            If Shown.Visible Then
+                Activate(Shown)
+                Return Shown
+            End If
+        Next
+        Return Nothing
     End Function
 
     Public Sub Activate(ByVal Target As Form)
@@ -80,6 +103,14 @@ Friend Module App
         Tick.Start()
         Return Texts
     End Function
+
+    ''' <summary>
+    ''' Selects row Index of a ListView as a tap does.
+    ''' </summary>
+    Public Sub SelectRow(ByVal List As ListView, ByVal Index As Integer)
+        List.Items(Index).Selected = True
+        List.Items(Index).Focused = True
+    End Sub
 
     Public Function Field(ByVal Target As Object, ByVal Name As String) As Object
         Return Target.GetType.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Target)
