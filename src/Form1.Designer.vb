@@ -111,7 +111,7 @@ Partial Class Form1
         Me.SumIncLabel.Font = New System.Drawing.Font("Tahoma", 7.0!, System.Drawing.FontStyle.Regular)
         Me.SumIncLabel.Location = New System.Drawing.Point(18, 244)
         Me.SumIncLabel.Name = "SumIncLabel"
-        Me.SumIncLabel.Size = New System.Drawing.Size(70, 10)
+        Me.SumIncLabel.Size = New System.Drawing.Size(70, 12)
         Me.SumIncLabel.Text = "Total Income"
         Me.SumIncLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
@@ -121,7 +121,7 @@ Partial Class Form1
         Me.SumExpLabel.Font = New System.Drawing.Font("Tahoma", 7.0!, System.Drawing.FontStyle.Regular)
         Me.SumExpLabel.Location = New System.Drawing.Point(94, 244)
         Me.SumExpLabel.Name = "SumExpLabel"
-        Me.SumExpLabel.Size = New System.Drawing.Size(70, 10)
+        Me.SumExpLabel.Size = New System.Drawing.Size(70, 12)
         Me.SumExpLabel.Text = "Total Expense"
         Me.SumExpLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
@@ -131,7 +131,7 @@ Partial Class Form1
         Me.SumBalLabel.Font = New System.Drawing.Font("Tahoma", 7.0!, System.Drawing.FontStyle.Regular)
         Me.SumBalLabel.Location = New System.Drawing.Point(167, 244)
         Me.SumBalLabel.Name = "SumBalLabel"
-        Me.SumBalLabel.Size = New System.Drawing.Size(70, 10)
+        Me.SumBalLabel.Size = New System.Drawing.Size(70, 12)
         Me.SumBalLabel.Text = "Total Balance"
         Me.SumBalLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
@@ -142,7 +142,7 @@ Partial Class Form1
         Me.SumIncome.ForeColor = System.Drawing.Color.Green
         Me.SumIncome.Location = New System.Drawing.Point(18, 254)
         Me.SumIncome.Name = "SumIncome"
-        Me.SumIncome.Size = New System.Drawing.Size(70, 12)
+        Me.SumIncome.Size = New System.Drawing.Size(70, 13)
         Me.SumIncome.Text = "0.00"
         Me.SumIncome.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
@@ -153,7 +153,7 @@ Partial Class Form1
         Me.SumExpense.ForeColor = System.Drawing.Color.Blue
         Me.SumExpense.Location = New System.Drawing.Point(94, 254)
         Me.SumExpense.Name = "SumExpense"
-        Me.SumExpense.Size = New System.Drawing.Size(70, 12)
+        Me.SumExpense.Size = New System.Drawing.Size(70, 13)
         Me.SumExpense.Text = "0.00"
         Me.SumExpense.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
@@ -164,7 +164,7 @@ Partial Class Form1
         Me.SumBalance.ForeColor = System.Drawing.Color.Magenta
         Me.SumBalance.Location = New System.Drawing.Point(167, 254)
         Me.SumBalance.Name = "SumBalance"
-        Me.SumBalance.Size = New System.Drawing.Size(70, 12)
+        Me.SumBalance.Size = New System.Drawing.Size(70, 13)
         Me.SumBalance.Text = "0.00"
         Me.SumBalance.TextAlign = System.Drawing.ContentAlignment.TopRight
         '

@@ -288,7 +288,7 @@ Public Class Form12
         ReportSet.Date1.Value = Today
         ReportSet.Date2.Value = Today
         ReportSet.ComboBox1.SelectedIndex = 0
-        Me.CreateGraphics()
+        Me.Invalidate()
         Me.ResumeLayout()
     End Sub
 

@@ -379,7 +379,7 @@ Public Class Form13
         ReportSet.Date1.Value = DateSerial(Today.Year, Today.Month, 1)
         ReportSet.Date2.Value = DateSerial(Today.Year, Today.Month, 1).AddMonths(1).AddDays(-1)
         ReportSet.ComboBox1.SelectedIndex = 0
-        Me.CreateGraphics()
+        Me.Invalidate()
         Me.ResumeLayout()
 
 

@@ -326,7 +326,7 @@ Public Class Form4
         ReportSet.Date1.Value = Today
         ReportSet.Date2.Value = Today
         ReportSet.ComboBox1.SelectedIndex = 0
-        CreateGraphics()
+        Me.Invalidate()
         Me.ResumeLayout()
 
     End Sub
