@@ -43,13 +43,14 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub DeletedRowsLeaveTheTableInFormThreesLoop()
+    Public Sub LoadedRowsLeaveTheTableWhenDeletedInFormThreesLoop()
         Dim Data As DeviceApplication1.DataSet1 = Start().DataSet11
         Dim Budget As Integer = Data.Budget.AddBudgetRow("Loop", 0, 0, "").ID
         Data.BudgetDistrib.AddBudgetDistribRow(Budget, 1, 0)
         Data.BudgetDistrib.AddBudgetDistribRow(Budget, 2, 0)
         Dim Other As Integer = Data.BudgetDistrib.AddBudgetDistribRow(Budget + 1, 3, 0).ID
         Data.BudgetDistrib.AddBudgetDistribRow(Budget, 4, 0)
+        Data = Restart().DataSet11
         Dim Count As Integer = Data.BudgetDistrib.Count
         Dim i As Integer = 0
         While i < Data.BudgetDistrib.Count
