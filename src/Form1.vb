@@ -164,6 +164,7 @@ Public Class Form1
         PFDMinimize = False
     End Sub
     Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.WindowState = FormWindowState.Maximized
         Me.SuspendLayout()
         MyHeader1.SelectItem(2)
         Me.AccReq.SetAccountReq(AccID.Text)

@@ -21,6 +21,10 @@ Public Class Form10
         End If
     End Sub
 
+    Private Sub Form10_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        Form1.Close()
+    End Sub
+
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Form1.SetDateType = ComboBox1.SelectedIndex
     End Sub

@@ -16,6 +16,10 @@ Public Class Form11
         End If
     End Sub
 
+    Private Sub Form11_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        Form1.Close()
+    End Sub
+
     ''' <summary>
     ''' LinkLabel1 is the monthly bars (Form4), LinkLabel5 the balance (Form13); the others open the
     ''' shares (Form12) with the ReportType held in their Tag.

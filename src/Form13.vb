@@ -351,6 +351,7 @@ Public Class Form13
     End Sub
 
     Private Sub Form13_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.WindowState = FormWindowState.Maximized
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
 

@@ -142,6 +142,7 @@ Public Class Form16
     End Sub
 
     Private Sub Form16_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
+        Me.WindowState = FormWindowState.Maximized
         Dim height As Integer = MyListBox.GetItemHeight()
         ' Icon scale factor, at least 1. For example, an item height of 26 gives Floor(26 / 11) =
         ' 2, so icons are 22x22.

@@ -299,6 +299,10 @@ Public Class Form3
         End If
     End Sub
 
+    Private Sub Form3_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        Form1.Close()
+    End Sub
+
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click, ContextMenuItem1.Click
         ' A new budget is allowed only while at most one exists.
         If Form1.DataSet11.Budget.Count > 1 Then

@@ -306,6 +306,7 @@ Public Class Form4
 #End Region
 
     Private Sub Form4_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Me.WindowState = FormWindowState.Maximized
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         MaxX = Screen.PrimaryScreen.WorkingArea.Width

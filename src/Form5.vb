@@ -34,6 +34,10 @@ Public Class Form5
         End If
     End Sub
 
+    Private Sub Form5_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        Form1.Close()
+    End Sub
+
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         Form1.ChangeForm = True
         Form6.Visible = True

@@ -12,6 +12,16 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub ClosingAMainScreenEndsTheProgramAndSavesTheData()
+        Dim Main As DeviceApplication1.Form1 = Start()
+        Dim Acc As Integer = Main.DataSet11.Account.AddAccountRow("Closed from Accounts", 0, 0).ID
+        Header(Main, 1).Close()
+        Assert.True(Main.IsDisposed)
+        Main = Restart()
+        Assert.Equal("Closed from Accounts", Main.DataSet11.Account.FindByID(Acc).s_Name)
+    End Sub
+
+    <Fact>
     Public Sub SettingsReachTheListAndSurviveARestart()
         Dim Main As DeviceApplication1.Form1 = Restart(True)
         Dim Acc As Integer = NewAccount("Settings", "USD")
