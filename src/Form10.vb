@@ -104,9 +104,17 @@ Public Class Form10
         Dim BackupFile As String = Form1.BackupPath + "\" + Path.GetFileName(Form1.GetDataFile())
         Form1.ChangeForm = True
         If File.Exists(BackupFile) Then
+            Dim Kept As New MemoryStream
+            Form1.DataSet11.WriteXml(Kept)
             Form1.DataSet11.Clear()
-            Form1.LoadData(BackupFile)
-            MsgBox("Data restored")
+            If Form1.LoadData(BackupFile) Then
+                MsgBox("Data restored")
+            Else
+                Form1.DataSet11.Clear()
+                Kept.Position = 0
+                Form1.DataSet11.ReadXml(Kept)
+                MsgBox("Restore failed. The backup in " + Form1.BackupPath + " cannot be read")
+            End If
         Else
             MsgBox("No backup in " + Form1.BackupPath)
         End If

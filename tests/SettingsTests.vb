@@ -75,4 +75,22 @@ Public Class SettingsTests
         F.Form10.TextBox1.Text = Main.GetDataFolder()
     End Sub
 
+    <Fact>
+    Public Sub AnUnreadableBackupLeavesTheDataAsTheyWere()
+        Dim Main As DeviceApplication1.Form1 = Start()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        File.WriteAllText(Path.Combine(Folder, Path.GetFileName(Main.GetDataFile())), "not a backup")
+        Activate(F.Form10)
+        F.Form10.TextBox1.Text = Folder
+        Dim Acc As Integer = Main.DataSet11.Account.AddAccountRow("Unsaved", 0, 0).ID
+        Dim Categories As Integer = Main.DataSet11.Category.Count
+        Dim Box As List(Of String) = AnswerMsgBox(DialogResult.OK)
+        Click(F.Form10.MenuItem2)
+        Assert.Contains("Restore failed", Box(0))
+        Assert.Equal("Unsaved", Main.DataSet11.Account.FindByID(Acc).s_Name)
+        Assert.Equal(Categories, Main.DataSet11.Category.Count)
+        F.Form10.TextBox1.Text = Main.GetDataFolder()
+    End Sub
+
 End Class
