@@ -407,7 +407,7 @@ Public Class Form13
 
         ' Datum2 is the first day after the range, so the +1 leaves one slot past the last day.
         ' Example: 1 Mar to 31 Mar gives DateDiff 31, CountDays 32, indexes 0 to 32.
-        CountDays = DateDiff(DateInterval.Day, Datum1, Datum2) + 1
+        CountDays = Math.Max(DateDiff(DateInterval.Day, Datum1, Datum2) + 1, 1)
         ReDim DataArray(CountDays)
 
         ' -1 marks a day with no movement; it is replaced below by a movement ID or by the carried

@@ -363,13 +363,13 @@ Public Class Form3
         Select Case ComboBox1.SelectedIndex
 
             Case 0 'Last Month
-                BeginDate = (Now.AddMonths(-1).AddDays(-Now.Day + 1)).Date
+                BeginDate = (Now.AddDays(-Now.Day + 1).AddMonths(-1)).Date
                 ' FinalDate is the last day of the period, inclusive.
                 FinalDate = BeginDate.AddMonths(1).AddDays(-1)
                 PeriodMonths = 1
 
             Case 1 'Last Quarter
-                BeginDate = (Now.AddMonths(-3).AddDays(-Now.Day + 1)).Date
+                BeginDate = (Now.AddDays(-Now.Day + 1).AddMonths(-3)).Date
                 ' This steps back to the first month of the quarter. For example, from 1 May, (5 -
                 ' 1) Mod 3 = 1 gives 1 April, and FinalDate becomes 30 June.
                 Mnth = (BeginDate.Month - 1) Mod 3
@@ -400,12 +400,12 @@ Public Class Form3
                 PeriodMonths = 12
 
             Case 6 'Next Month
-                BeginDate = (Now.AddMonths(1).AddDays(-Now.Day + 1)).Date
+                BeginDate = (Now.AddDays(-Now.Day + 1).AddMonths(1)).Date
                 FinalDate = BeginDate.AddMonths(1).AddDays(-1)
                 PeriodMonths = 1
 
             Case 7 'Next Quarter
-                BeginDate = (Now.AddMonths(3).AddDays(-Now.Day + 1)).Date
+                BeginDate = (Now.AddDays(-Now.Day + 1).AddMonths(3)).Date
                 Mnth = (BeginDate.Month - 1) Mod 3
                 BeginDate = BeginDate.AddMonths(-Mnth)
 
