@@ -51,7 +51,11 @@ Public Class Form1
             MyBlockSize = 0
         End If
 
-        LoadData()
+        If Not LoadData() AndAlso File.Exists(GetDataFile()) Then
+            DataSet11.Clear()
+            File.Copy(GetDataFile(), GetDataFile() + ".bad", True)
+            MsgBox("The data file cannot be read. It is kept as " + GetDataFile() + ".bad")
+        End If
         Dim CurTime As String
         Dim MY_DATAFOLDER As String = GetDataFolder()
         Try
@@ -626,7 +630,7 @@ Public Class Form1
     End Function
 
     Private Sub Panel2_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Panel2.Paint
-        e.Graphics.DrawRectangle(New System.Drawing.Pen(Color.Black), 0, 0, Me.Panel2.Width - 1, Me.Panel2.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Black, 0, 0, Me.Panel2.Width - 1, Me.Panel2.Height - 1)
     End Sub
     Private Sub CloseStartPanel(ByVal sender As Object, ByVal e As EventArgs) Handles UnregisteredText.Click, ButtonOk.Click, Panel2.LostFocus, Panel2.Click
         Panel2.Visible = False

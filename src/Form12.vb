@@ -26,6 +26,8 @@ Public Class Form12
         Dim MyPointArr As Point() = {MyPoint0, MyPoint1, MyPoint2, MyPoint3}
         BackBrush = New SolidBrush(Color.White)
         e.Graphics.FillPolygon(BackBrush, MyPointArr)
+        BackBrush.Dispose()
+        FontBrush.Dispose()
 
     End Sub
     ''' <summary>
@@ -296,7 +298,7 @@ Public Class Form12
     Private Sub Form12_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         MaxX = Screen.PrimaryScreen.WorkingArea.Width
         MaxY = Screen.PrimaryScreen.WorkingArea.Height
-        Me.CreateGraphics()
+        Me.Invalidate()
     End Sub
 
     Private Sub Form12_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

@@ -46,6 +46,7 @@ Public Class Form13
         p4 = New Point(x, y + width)
         Dim points As Point() = {p1, p2, p3, p4}
         e.Graphics.FillPolygon(MyBrush, points)
+        MyBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -89,6 +90,7 @@ Public Class Form13
         p3 = New Point(MaxX, StartY)
         p4 = New Point(0, StartY)
         points = {p1, p2, p3, p4}
+        SleepingBrush.Dispose()
         SleepingBrush = New SolidBrush(Color.White)
         e.Graphics.FillPolygon(SleepingBrush, points)
         GrayPen = New Pen(Color.LightGray, 1)
@@ -155,6 +157,10 @@ Public Class Form13
                 End If
             End If
         Next
+        SleepingBrush.Dispose()
+        GrayPen.Dispose()
+        GridColorPen.Dispose()
+        GridColorBrush.Dispose()
 
     End Sub
 
@@ -190,7 +196,7 @@ Public Class Form13
         Dim GridInterval() = New Int32() {1, 2, 5, 10, 15, 30, 60, 90, 180, 360}
         Dim DateStart As DateTime
         Dim IntervalIndex As Int32
-        DateStart = ReportSet.Date1.Value
+        DateStart = DateSerial(Year(ReportSet.Date1.Value), Month(ReportSet.Date1.Value), 1)
         'determine the grid line interval
         IntervalIndex = 0
         ' Picks the smallest step in days whose span is at least 4 pixels wide. Example: 200
@@ -272,6 +278,7 @@ Public Class Form13
                 End If
                 CoorXLabel = CoorXLabel - (e.Graphics.MeasureString(TextLabel, GridFont).Width / 2)
                 e.Graphics.DrawString(TextLabel, GridFont, ColorBrush, CoorXLabel, StartY + 3)
+                ColorBrush.Dispose()
             End If
             '------------end of the printing ---------------
 
@@ -348,6 +355,7 @@ Public Class Form13
                     DayNum = DayNum + DateDiff(DateInterval.Day, DateStart.AddDays(DayNum), AxisLabelDate2)
             End Select
         End While
+        RectangleLine.Dispose()
     End Sub
 
     Private Sub Form13_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -537,7 +545,7 @@ Public Class Form13
         ' Drawing bounds follow the screen working area, not the client size.
         MaxX = Screen.PrimaryScreen.WorkingArea.Width
         MaxY = Screen.PrimaryScreen.WorkingArea.Height
-        Me.CreateGraphics()
+        Me.Invalidate()
 
     End Sub
     'Handle Form close and keyboard input

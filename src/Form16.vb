@@ -175,8 +175,9 @@ Public Class Form16
                 Do While j < Form1.DataSet11.BudgetDistrib.Count
                     If Form1.DataSet11.BudgetDistrib(j).i_Budget = BudgetID And Form1.DataSet11.BudgetDistrib(j).i_Category = CategoriesArr(c) Then
                         Form1.DataSet11.BudgetDistrib(j).Delete()
+                    Else
+                        j += 1
                     End If
-                    j += 1
                 Loop
             Else
                 j = 0

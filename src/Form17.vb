@@ -100,7 +100,7 @@ Public Class Form17
             ButtonCancel.Top = ButtonOk.Top
             FormType = 2
         End If
-
+        Me.ResumeLayout()
 
     End Sub
 

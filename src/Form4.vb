@@ -38,6 +38,7 @@ Public Class Form4
         Dim pointsRec() As Point = New Point() {p1, p2, p3, p4}
         Dim b As SolidBrush = New SolidBrush(MyColor)
         e.Graphics.FillPolygon(b, pointsRec)
+        b.Dispose()
     End Sub
 
     Private Sub ShowGrid(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -172,6 +173,11 @@ Public Class Form4
                 End If
             End If
         Next i
+        TextBrush.Dispose()
+        dr.Dispose()
+        b.Dispose()
+        p.Dispose()
+        penBlack.Dispose()
     End Sub
 
     ''' <summary>
@@ -197,6 +203,9 @@ Public Class Form4
         e.Graphics.FillPolygon(b1, ptsFace)
         e.Graphics.FillPolygon(b2, ptsTop)
         e.Graphics.FillPolygon(b3, ptsSide)
+        b1.Dispose()
+        b2.Dispose()
+        b3.Dispose()
     End Sub
 
     ''' <summary>
@@ -298,6 +307,7 @@ Public Class Form4
                 ShowMonth = CInt(ShowMonth - (wdth / 2))
                 Dim ndr As SolidBrush = New SolidBrush(Color.Black)
                 e.Graphics.DrawString(Format(ReportSet.Date1.Value.AddMonths(i), "MM/yy"), GridFont, ndr, ShowMonth, StartY + 3)
+                ndr.Dispose()
             End If
 
         Next i
@@ -442,7 +452,7 @@ Public Class Form4
     Private Sub Form4_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         MaxX = Screen.PrimaryScreen.WorkingArea.Width
         MaxY = Screen.PrimaryScreen.WorkingArea.Height
-        CreateGraphics()
+        Invalidate()
     End Sub
 
     Private Sub Form4_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

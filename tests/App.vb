@@ -22,9 +22,9 @@ Friend Module App
 
     ''' <summary>
     ''' Closes the program as its main window does, then starts it again. Fresh removes the data
-    ''' file and the registry values first, so the start is a first one.
+    ''' file and the registry values first, so the start is a first one; Data replaces the data file.
     ''' </summary>
-    Public Function Restart(Optional ByVal Fresh As Boolean = False) As DeviceApplication1.Form1
+    Public Function Restart(Optional ByVal Fresh As Boolean = False, Optional ByVal Data() As Byte = Nothing) As DeviceApplication1.Form1
         Dim DataFile As String = F.Form1.GetDataFile()
         Dim Key As String = F.Form1.RegistryPath
         Dim Main As DeviceApplication1.Form1 = F.Form1
@@ -44,6 +44,7 @@ Friend Module App
             File.Delete(DataFile)
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Key.Substring(Key.IndexOf("\") + 1), False)
         End If
+        If Data IsNot Nothing Then File.WriteAllBytes(DataFile, Data)
         Return Start()
     End Function
 

@@ -34,6 +34,14 @@ Public Class DataTests
         Main = Restart()
         Assert.Equal(Before, Main.DataSet11.GetXml())
         Assert.Equal(AccID + 1, Main.DataSet11.Account.AddAccountRow("Next", 0, 0).ID)
+
+        Dim Cut() As Byte = File.ReadAllBytes(Main.GetDataFile())
+        Array.Resize(Cut, 100)
+        Dim Texts As List(Of String) = AnswerMsgBox(DialogResult.OK)
+        Main = Restart(False, Cut)
+        Assert.Equal(1, Texts.Count)
+        Assert.Equal(Cut, File.ReadAllBytes(Main.GetDataFile() + ".bad"))
+        Assert.Equal(0, Main.DataSet11.Account.Count)
     End Sub
 
     <Fact>
