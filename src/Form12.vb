@@ -44,7 +44,9 @@ Public Class Form12
         ListView1.Items.Clear()
         ImageList1.Images.Clear()
         For i As Integer = 0 To RecordsCount
-            e.Graphics.FillPie(New SolidBrush(Colors(i Mod 10)), PieRect, Angle, DataArray(i, 3))
+            Using Slice As New SolidBrush(Colors(i Mod 10))
+                e.Graphics.FillPie(Slice, PieRect, Angle, DataArray(i, 3))
+            End Using
             Angle += DataArray(i, 3)
             ImageList1.Images.Add(CreateBitmap(16, Colors(i Mod 10)))
             ' The two keys DataPrepare gives to moves with no known category or payee.

@@ -32,11 +32,13 @@ Public Class MyButton
         If MyGrayBackground Then
             BackBrush = Color.LightGray
         End If
-        e.Graphics.FillRectangle(New SolidBrush(BackBrush), 0, 0, Me.Width, Me.Height)
-        e.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, Me.Width - 1, Me.Height - 1)
+        e.Graphics.Clear(BackBrush)
+        e.Graphics.DrawRectangle(Pens.Black, 0, 0, Me.Width - 1, Me.Height - 1)
         Dim TextSize As SizeF = e.Graphics.MeasureString(MyButtonText, Me.Font)
-        e.Graphics.DrawString(MyButtonText, Me.Font, New SolidBrush(Me.ForeColor), _
-            (Me.Width - TextSize.Width) / 2, (Me.Height - TextSize.Height) / 2)
+        Using TextBrush As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(MyButtonText, Me.Font, TextBrush, _
+                (Me.Width - TextSize.Width) / 2, (Me.Height - TextSize.Height) / 2)
+        End Using
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
