@@ -5,7 +5,6 @@ Imports System.Security.Cryptography
 
 Public Class Form1
 
-    Private MyTrID As Integer
     Private TempWriteFile As FileStream
     Public RegistryPath As String
     Private ShowTrArr() As Integer
@@ -21,8 +20,8 @@ Public Class Form1
     Public SetTwoLine As Integer
     Public BackupPath As String
     Public SelectTodayDate As Boolean
-    Public rtq0() As Byte
-    Public rtq1() As Byte
+    Public DataKey() As Byte
+    Public DataIV() As Byte
     Public ChangeForm As Boolean = False
     Public FontSize As Short
     Public CurrencySymb As String
@@ -228,7 +227,6 @@ Public Class Form1
         End If
     End Sub
     Public Sub RefreshListView(Optional ByVal SelTrID As Integer = 0)
-        Dim totArr As Integer
         Dim sumPlus As Integer
         Dim sumMinus As Integer
         Dim i As Integer
@@ -244,7 +242,6 @@ Public Class Form1
         Dim Include As Boolean
         ReDim ShowTrArr(100)
 
-        TrCount = 0
         TrCount = Me.DataSet11.ArcMove.Count
 
         Try
@@ -371,7 +368,6 @@ Public Class Form1
             End If
 
         Next
-        totArr = sumPlus + sumMinus
         Me.SumIncome.Text = Replace(((sumPlus) / 100).ToString("C"), CurrencySymb, "")
         Me.SumExpense.Text = Replace(((Math.Abs(sumMinus)) / 100).ToString("C"), CurrencySymb, "")
 
@@ -679,20 +675,20 @@ Public Class Form1
                 RijndaelAlg.KeySize = Me.MyKeySize * 8
                 RijndaelAlg.BlockSize = Me.MyBlockSize * 8
 
-                s = New CryptoStream(fs, RijndaelAlg.CreateEncryptor(Me.rtq0, Me.rtq1), CryptoStreamMode.Write)
+                s = New CryptoStream(fs, RijndaelAlg.CreateEncryptor(Me.DataKey, Me.DataIV), CryptoStreamMode.Write)
 
 
                 Me.DataSet11.WriteXml(s)
 
-            Catch exit_ As Exception
-                MsgBox("Error with file save. " + exit_.Message)
+            Catch ex As Exception
+                MsgBox("Error with file save. " + ex.Message)
             Finally
                 If s IsNot Nothing Then
                     s.Close()
                 End If
             End Try
-        Catch exit_ As Exception
-            MsgBox("Error with file create. " + DataFile + " " + exit_.Message)
+        Catch ex As Exception
+            MsgBox("Error with file create. " + DataFile + " " + ex.Message)
         Finally
             If fs IsNot Nothing Then
                 fs.Close()
@@ -761,8 +757,6 @@ Public Class Form1
         Dim GoodKeySize As Boolean
         Dim KeySize As Integer
         Dim i As Integer
-        Dim TmpBtArr0() As Byte
-        Dim TmpBtArr1() As Byte
 
         Try
             RT = Rijndael.Create
@@ -801,19 +795,12 @@ Public Class Form1
                 Me.MyBlockSize = KeySize / 8
             End If
 
-            TmpBtArr0 = New Byte(31) {}
-            Me.rtq0 = TmpBtArr0
-            ReDim TmpBtArr0(0)
-            ReDim Preserve Me.rtq0(Me.MyKeySize - 1)
-
-            TmpBtArr1 = New Byte(31) {}
-            Me.rtq1 = TmpBtArr1
-            ReDim TmpBtArr1(0)
-            ReDim Preserve Me.rtq1(Me.MyBlockSize - 1)
+            ReDim Me.DataKey(Me.MyKeySize - 1)
+            ReDim Me.DataIV(Me.MyBlockSize - 1)
 
             RT.KeySize = Me.MyKeySize * 8
             RT.BlockSize = Me.MyBlockSize * 8
-        Catch exit_ As Exception
+        Catch ex As Exception
             Ret = False
         End Try
 
@@ -828,20 +815,20 @@ Public Class Form1
                 Try
                     fs = File.Open(DataFile, FileMode.OpenOrCreate)
                     Try
-                        s = New CryptoStream(fs, RT.CreateDecryptor(Me.rtq0, Me.rtq1), CryptoStreamMode.Read)
+                        s = New CryptoStream(fs, RT.CreateDecryptor(Me.DataKey, Me.DataIV), CryptoStreamMode.Read)
                         Me.DataSet11.ReadXml(s)
-                    Catch exit_ As Exception
+                    Catch ex As Exception
                         Ret = False
                     Finally
                         s.Close()
                     End Try
-                Catch exit_ As Exception
+                Catch ex As Exception
                     Ret = False
                 Finally
                     fs.Close()
                 End Try
             End If
-        Catch exit_ As Exception
+        Catch ex As Exception
             Ret = False
         End Try
         Return Ret
