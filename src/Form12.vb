@@ -13,8 +13,6 @@ Public Class Form12
 
     Private Sub ShowGrid(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim BackBrush As SolidBrush
-        Dim ResizeG As SizeF
-        Dim FontBrush As New SolidBrush(Color.Black)
         StartX = MaxX / 2
         StartY = ListView1.Top - 10
         EndY = LinkLabel2.Bottom + 10
@@ -27,7 +25,6 @@ Public Class Form12
         BackBrush = New SolidBrush(Color.White)
         e.Graphics.FillPolygon(BackBrush, MyPointArr)
         BackBrush.Dispose()
-        FontBrush.Dispose()
 
     End Sub
     ''' <summary>

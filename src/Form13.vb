@@ -27,7 +27,6 @@ Public Class Form13
     Dim GreenPen As New Pen(Color.Green, 1)
     Dim BluePen As New Pen(Color.Blue, 1)
     Dim RedPen As New Pen(Color.Red, 1)
-    Dim WhitePen As New Pen(Color.Red, 2)
     Dim OneRowHeight As Integer
     Dim Multiplier As Integer
     Dim GridFont As New Font("Tahoma", 7, FontStyle.Regular)
@@ -57,7 +56,7 @@ Public Class Form13
     Private Sub ShowGrid(ByVal e As System.Windows.Forms.PaintEventArgs)
         'this sub also determines the position of columns: StartX, EndX, StartY,EndY, and ZeroY 
         Dim points As Point() 'coordinates of the area where the grid will be drawn
-        Dim SleepingBrush As SolidBrush 'Brush to draw the grid area (fill it with specific color)
+        Dim BackBrush As SolidBrush 'Brush to draw the grid area (fill it with specific color)
         Dim GridColorBrush As SolidBrush 'Brush to draw the text inside the grid
         Dim GridColorPen As Pen
         Dim GrayPen As Pen
@@ -65,8 +64,7 @@ Public Class Form13
         Dim TextLenght As Integer 'Holds the maximum width in pixel for the longest number on the grid
         Dim TextHeight As Integer 'Holds the maximum heght in pixel for the largest digit on the grid
         Dim TextString As String
-        Dim StringSize As New Size
-        Dim StringWidth, StringHeight As SizeF
+        Dim StringWidth As SizeF
         Dim GLI As Integer 'Get Legend Interval
         Dim RowInterval As Integer
 
@@ -84,15 +82,13 @@ Public Class Form13
         ' screens over 320 pixels in either direction.
         If MaxX > 320 Or MaxY > 320 Then StartY = MaxY - 10 - 2 * StringWidth.Height - 52 Else StartY = MaxY - 10 - 2 * StringWidth.Height - 26
         TextHeight = StringWidth.Height
-        SleepingBrush = New SolidBrush(Color.Black)
         p1 = New Point(0, EndY)
         p2 = New Point(MaxX, EndY)
         p3 = New Point(MaxX, StartY)
         p4 = New Point(0, StartY)
         points = {p1, p2, p3, p4}
-        SleepingBrush.Dispose()
-        SleepingBrush = New SolidBrush(Color.White)
-        e.Graphics.FillPolygon(SleepingBrush, points)
+        BackBrush = New SolidBrush(Color.White)
+        e.Graphics.FillPolygon(BackBrush, points)
         GrayPen = New Pen(Color.LightGray, 1)
         GridColorPen = New Pen(Color.Black)
 
@@ -157,7 +153,7 @@ Public Class Form13
                 End If
             End If
         Next
-        SleepingBrush.Dispose()
+        BackBrush.Dispose()
         GrayPen.Dispose()
         GridColorPen.Dispose()
         GridColorBrush.Dispose()
@@ -175,23 +171,20 @@ Public Class Form13
         Dim DayNumLabel As Integer
         Dim CoorX As Integer
         Dim CoorY As Integer
-        Dim OldCoorY As Integer
         Dim CoorXLabel As Integer
         Dim TextLabel As String
         Dim TextLabelSize As SizeF
         Dim TextLenght, TextHeight As Integer
         Dim ColorBrush As SolidBrush
         Dim GridColor As Color
-        Dim AxisLabelInterval As Integer
         Dim AxisLabelX, AxisLabelDate1, AxisLabelDate2 As DateTime
-        Dim DayNumLabelNext As Int32
         Dim VerticalLines As Boolean
         Dim points() As Point
         GridColor = Nothing
 
         Dim LabelPrototype As String = "00.00.00"
         Dim RectangleLine As Pen
-        Dim x1, x2, grid_far_right_boundary, X, previous_CoorY As Int32
+        Dim grid_far_right_boundary, previous_CoorY As Int32
 
         Dim GridInterval() = New Int32() {1, 2, 5, 10, 15, 30, 60, 90, 180, 360}
         Dim DateStart As DateTime
@@ -222,10 +215,9 @@ Public Class Form13
         TextLenght = TextLabelSize.Width
         GridColor = Color.FromArgb(70, 185, 70)
         RectangleLine = New Pen(GridColor)
-        x1 = StartX - 4
         grid_far_right_boundary = StartX
         ' -1 makes the first segment flat at the first point's height.
-        previous_CoorY = -1 'used to start the first horizontal line from x1 (left bottom corner) 
+        previous_CoorY = -1
 
         DayNum = 0
         While DayNum <= CountDays 'For each data print a vertical and horizintal line with a point in the and of it
