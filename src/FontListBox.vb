@@ -168,17 +168,17 @@ Public Class FontListBox
 
         Select Case ListType
             Case 4
-                Text1(g, Items(it), fore, r.X + 2, r.Y, c1, lh, False)
-                Text1(g, Items(it + 1), fore, r.X + c1, r.Y, r.Width - c1 - c3, lh, False)
-                Text1(g, Items(it + 2), sumC, r.Right - c3, r.Y, c3 - 2, lh, True)
-                Text1(g, Items(it + 3), fore, r.X + 2, r.Y + lh, c1, lh, False)
-                Text1(g, Items(it + 4), fore, r.X + c1, r.Y + lh, r.Width - c1 - c3, lh, False)
-                Text1(g, Items(it + 5), balC, r.Right - c3, r.Y + lh, c3 - 2, lh, True)
+                DrawText(g, Items(it), fore, r.X + 2, r.Y, c1, lh, False)
+                DrawText(g, Items(it + 1), fore, r.X + c1, r.Y, r.Width - c1 - c3, lh, False)
+                DrawText(g, Items(it + 2), sumC, r.Right - c3, r.Y, c3 - 2, lh, True)
+                DrawText(g, Items(it + 3), fore, r.X + 2, r.Y + lh, c1, lh, False)
+                DrawText(g, Items(it + 4), fore, r.X + c1, r.Y + lh, r.Width - c1 - c3, lh, False)
+                DrawText(g, Items(it + 5), balC, r.Right - c3, r.Y + lh, c3 - 2, lh, True)
             Case 5
-                Text1(g, Items(it), fore, r.X + 2, r.Y, c1, lh, False)
-                Text1(g, Items(it + 1), fore, r.X + c1, r.Y, r.Width - c1 - c3 - c4, lh, False)
-                Text1(g, Items(it + 2), sumC, r.Right - c4 - c3, r.Y, c3, lh, True)
-                Text1(g, Items(it + 3), balC, r.Right - c4, r.Y, c4 - 2, lh, True)
+                DrawText(g, Items(it), fore, r.X + 2, r.Y, c1, lh, False)
+                DrawText(g, Items(it + 1), fore, r.X + c1, r.Y, r.Width - c1 - c3 - c4, lh, False)
+                DrawText(g, Items(it + 2), sumC, r.Right - c4 - c3, r.Y, c3, lh, True)
+                DrawText(g, Items(it + 3), balC, r.Right - c4, r.Y, c4 - 2, lh, True)
             Case 6
                 Dim x As Integer = r.X + 2
                 If Items(it + 1) = "Z" Then x += lh
@@ -188,12 +188,12 @@ Public Class FontListBox
                     g.DrawImage(MyImageList.Images(im), x, r.Y + (lh - sz.Height) \ 2, sz.Width, sz.Height)
                     x += sz.Width + 3
                 End If
-                Text1(g, Items(it), fore, x, r.Y, r.Right - x, lh, False)
+                DrawText(g, Items(it), fore, x, r.Y, r.Right - x, lh, False)
         End Select
     End Sub
 
     ' Draws s on one line in the given box, clipped with an ellipsis; right-aligned when farRight.
-    Private Sub Text1(ByVal g As Graphics, ByVal s As String, ByVal c As Color, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal farRight As Boolean)
+    Private Sub DrawText(ByVal g As Graphics, ByVal s As String, ByVal c As Color, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal farRight As Boolean)
         If w <= 0 Then Exit Sub
         Dim f As New StringFormat(StringFormatFlags.NoWrap)
         f.Trimming = StringTrimming.EllipsisCharacter

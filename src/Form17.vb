@@ -156,11 +156,9 @@ Public Class Form17
         HideInputPanel()
 
         If FormType = 0 Then
-            Dim i As Integer
-            i = Form1.DataSet11.Budget.AddBudgetRow(s_Name, i_Sum, i_Type, "").ID
             ' BudgetID now holds the new row's ID, so the next activation opens in Edit mode
             ' unless the caller resets it.
-            BudgetID = i
+            BudgetID = Form1.DataSet11.Budget.AddBudgetRow(s_Name, i_Sum, i_Type, "").ID
             Form16.BudgetID = BudgetID
             Form16.Visible = True
             Me.Visible = False

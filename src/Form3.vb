@@ -269,7 +269,7 @@ Public Class Form3
 
     Private Sub Form3_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         MyHeader1.SelectItem(7)
-        MyListBox.Font = New System.Drawing.Font(MyListBox.Font.Name, CType(Form1.FontSize, Single), System.Drawing.FontStyle.Regular)
+        MyListBox.Font = New System.Drawing.Font(MyListBox.Font.Name, Form1.FontSize, System.Drawing.FontStyle.Regular)
         ' A width of 0 means none was saved, so the designer width is kept.
         If Form1.f3_00 > 0 Then MyListBox.Columns(0).Width = Form1.f3_00
         If Form1.f3_01 > 0 Then MyListBox.Columns(1).Width = Form1.f3_01
@@ -326,20 +326,18 @@ Public Class Form3
         If MyListBox.SelectedIndices.Count > 0 Then
             ' FocusedItem is read as the selected row.
             BudgetType = MyListBox.FocusedItem.SubItems.Item(4).Text
-            Dim si As String
-            si = MyListBox.FocusedItem.SubItems.Item(5).Text
-            BudgetID = CType(si, Integer)
-            If CType(BudgetType, String) = "B" Then
+            BudgetID = CType(MyListBox.FocusedItem.SubItems.Item(5).Text, Integer)
+            If BudgetType = "B" Then
                 Form17.BudgetID = BudgetID
                 Form17.BudgetDistrID = -1
-            ElseIf CType(BudgetType, String) = "D" Then
+            ElseIf BudgetType = "D" Then
                 Form17.BudgetID = -1
                 Form17.BudgetDistrID = BudgetID
             End If
             Form1.ChangeForm = True
             Form17.Visible = True
             Me.Visible = False
-            If CType(BudgetType, String) = "B" Then
+            If BudgetType = "B" Then
                 Form17.TextBox1.Focus()
             Else
                 Form17.MySumControl.TextBox1.Focus()
@@ -435,7 +433,7 @@ Public Class Form3
         If MsgBox("Delete Budget ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Budget") = MsgBoxResult.Yes Then
             BudgID = CType(p1, Integer)
             ' All lines of the budget are deleted before the budget row itself.
-            If CType(BudgetType, String) = "B" Then
+            If BudgetType = "B" Then
                 i = 0
                 While i < Form1.DataSet11.BudgetDistrib.Count
                     If Form1.DataSet11.BudgetDistrib(i).i_Budget = BudgID Then
@@ -445,7 +443,7 @@ Public Class Form3
                     End If
                 End While
                 Form1.DataSet11.Budget.FindByID(BudgID).Delete()
-            ElseIf CType(BudgetType, String) = "D" Then
+            ElseIf BudgetType = "D" Then
                 Form1.DataSet11.BudgetDistrib.FindByID(BudgID).Delete()
             End If
 
