@@ -28,11 +28,11 @@ Public Class MyButton
     End Property
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim BackBrush As Color = Color.White
+        Dim Fill As Color = Color.White
         If MyGrayBackground Then
-            BackBrush = Color.LightGray
+            Fill = Color.LightGray
         End If
-        e.Graphics.Clear(BackBrush)
+        e.Graphics.Clear(Fill)
         e.Graphics.DrawRectangle(Pens.Black, 0, 0, Me.Width - 1, Me.Height - 1)
         Dim TextSize As SizeF = e.Graphics.MeasureString(MyButtonText, Me.Font)
         Using TextBrush As New SolidBrush(Me.ForeColor)
