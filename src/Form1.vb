@@ -50,10 +50,11 @@ Public Class Form1
             MyBlockSize = 0
         End If
 
-        If Not LoadData() AndAlso File.Exists(GetDataFile()) Then
+        Dim DataFile As String = GetDataFile()
+        If Not LoadData() AndAlso File.Exists(DataFile) Then
             DataSet11.Clear()
-            File.Copy(GetDataFile(), GetDataFile() + ".bad", True)
-            MsgBox("The data file cannot be read. It is kept as " + GetDataFile() + ".bad")
+            File.Copy(DataFile, DataFile + ".bad", True)
+            MsgBox("The data file cannot be read. It is kept as " + DataFile + ".bad")
         End If
         Dim CurTime As String
         Dim MY_DATAFOLDER As String = GetDataFolder()
